@@ -719,7 +719,7 @@ line:
             ' Results are added to the existing selection, so each layer's call keeps what earlier
             ' layers selected.
             pSelEnv.CombinationMethod = esriSelectionResultEnum.esriSelectionResultAdd
-            m_pMap.SelectByShape(pGeometry, pSelEnv, False)
+            pFeatSel.SelectFeatures(pSpatialFilter, pSelEnv.CombinationMethod, False)
         Catch ex As Exception
             MsgBox("在根据缓冲多边形查询图层  " & pFeatureLayer.Name & " 要素时出现错误。错误原因：" & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "错误")
         End Try
@@ -866,6 +866,7 @@ line:
             Dim pAV As IActiveView
             Dim sLayerName As String
 
+            m_pMap.ClearSelection()
             ' 遍历所有的图层
             For lRowCount = 0 To pTable.Rows.Count - 1
                 pRow = pTable.Rows(lRowCount)
