@@ -174,6 +174,7 @@ Public NotInheritable Class BufferByPolyline
         If (frmBuffer.InitForm(m_hookHelper.FocusMap, pPolyline, m_pFillSymbol, m_OnSelFeatureColChange)) Then
             frmBuffer.ShowDialog()
         End If
+        frmBuffer.Dispose()
 
     End Sub
 

@@ -170,6 +170,7 @@ Public NotInheritable Class BufferByRect
         If (frmBuffer.InitForm(m_hookHelper.FocusMap, pEnvelope, m_pFillSymbol, m_OnSelFeatureColChange)) Then
             frmBuffer.ShowDialog()
         End If
+        frmBuffer.Dispose()
     End Sub
 
     Public Overrides Sub OnMouseMove(ByVal Button As Integer, ByVal Shift As Integer, ByVal X As Integer, ByVal Y As Integer)

@@ -134,5 +134,6 @@ Public NotInheritable Class BufferCommand
         If (frmBuffer.InitForm(m_hookHelper.FocusMap, m_pFillSymbol)) Then
             frmBuffer.ShowDialog()
         End If
+        frmBuffer.Dispose()
     End Sub
 End Class

@@ -178,6 +178,7 @@ Public NotInheritable Class BufferByPoint
             ' ShowDialog is modal, so OnMouseDown does not return until the dialog closes.
             FrmBuffer.ShowDialog()
         End If
+        FrmBuffer.Dispose()
 
     End Sub
 
@@ -357,6 +358,7 @@ Public NotInheritable Class BufferByCircle
             ' Modal, so the next click waits until this dialog is closed.
             FrmBuffer.ShowDialog()
         End If
+        FrmBuffer.Dispose()
 
     End Sub
 
@@ -524,6 +526,7 @@ Public NotInheritable Class BufferByPolygon
             ' Modal, so the next sketch waits until this dialog is closed.
             FrmBuffer.ShowDialog()
         End If
+        FrmBuffer.Dispose()
 
     End Sub
 

@@ -179,7 +179,7 @@ Partial Class UCBuffer
         '
         'rdGrpBufferDirect
         '
-        Me.rdGrpBufferDirect.EditValue = True
+        Me.rdGrpBufferDirect.EditValue = UCBuffer.BufferMode.OUTSIDEMODE
         Me.rdGrpBufferDirect.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.rdGrpBufferDirect.Location = New System.Drawing.Point(8, 38)
         Me.rdGrpBufferDirect.Name = "rdGrpBufferDirect"
@@ -188,7 +188,7 @@ Partial Class UCBuffer
         Me.rdGrpBufferDirect.Properties.Appearance.Options.UseBackColor = True
         Me.rdGrpBufferDirect.Properties.Appearance.Options.UseFont = True
         Me.rdGrpBufferDirect.Properties.BorderStyle = DevExpress.XtraEditors.Controls.BorderStyles.Office2003
-        Me.rdGrpBufferDirect.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "一般缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "向外缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "向里缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "双向缓冲")})
+        Me.rdGrpBufferDirect.Properties.Items.AddRange(New DevExpress.XtraEditors.Controls.RadioGroupItem() {New DevExpress.XtraEditors.Controls.RadioGroupItem(CType(0, UCBuffer.BufferMode), "一般缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(UCBuffer.BufferMode.OUTSIDEMODE, "向外缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(UCBuffer.BufferMode.INSIDEMODE, "向里缓冲"), New DevExpress.XtraEditors.Controls.RadioGroupItem(UCBuffer.BufferMode.ALLSIDEMODE, "双向缓冲")})
         Me.rdGrpBufferDirect.Size = New System.Drawing.Size(231, 47)
         Me.rdGrpBufferDirect.TabIndex = 50
         '

@@ -134,7 +134,7 @@ line:
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriMiles
                     Label5.Text = "英里"
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriMillimeters
-                    Label5.Text = "未知单位"
+                    Label5.Text = "毫米"
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriPoints
                     Label5.Text = "点"
             End Select
@@ -211,7 +211,7 @@ line:
         rdGrpBufferDirect.Properties.Items.Clear()
         Select Case sBufferMode
             Case "POINT"
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "向外缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.OUTSIDEMODE, "向外缓冲"))
 
                 ' bufMode and the enabled state of the boxes are set directly, to match the first
                 ' item, which is the outward option.
@@ -219,22 +219,22 @@ line:
                 ' For a point, clearing stays off until a buffer has been generated.
                 btnClearBuffer.Enabled = False
             Case "POLYLINE"
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "向外缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.OUTSIDEMODE, "向外缓冲"))
 
                 SetBufferModeCtrl("OUTSIDE")
 
             Case "POLYGON", "CIRCLE", "RECT", "SELECTFEATURE"
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "向外缓冲"))
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "向内缓冲"))
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "双向缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.OUTSIDEMODE, "向外缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.INSIDEMODE, "向内缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.ALLSIDEMODE, "双向缓冲"))
 
                 SetBufferModeCtrl("OUTSIDE")
 
             ' An empty string is handled the same way as a polygon.
             Case ""
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(True, "向外缓冲"))
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "向内缓冲"))
-                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(False, "双向缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.OUTSIDEMODE, "向外缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.INSIDEMODE, "向内缓冲"))
+                rdGrpBufferDirect.Properties.Items.Add(New DevExpress.XtraEditors.Controls.RadioGroupItem(BufferMode.ALLSIDEMODE, "双向缓冲"))
 
                 SetBufferModeCtrl("OUTSIDE")
 
@@ -314,7 +314,7 @@ line:
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriMiles
                     Label5.Text = "英里"
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriMillimeters
-                    Label5.Text = "未知单位"
+                    Label5.Text = "毫米"
                 Case ESRI.ArcGIS.esriSystem.esriUnits.esriPoints
                     Label5.Text = "点"
             End Select
@@ -343,11 +343,15 @@ line:
             dMaxDist = 100000    ' 不管地图是什么单位，都允许缓冲的最大范围是10万个单位（还得考虑选择的缓冲对象已经和地图单位强制转换）
         End If
 
+        ' Each value is parsed on its own, so bad text in one box leaves the other's value intact.
+        ' A value that failed to parse stays 0, and the zero checks below then reject an enabled
+        ' box holding bad text.
         Try
-            ' Both values are parsed inside one Try. If the outer text fails, the inner text is
-            ' not parsed, and any value that failed to parse stays 0. The zero checks below then
-            ' reject an enabled box holding bad text.
             dTmpOuterDist = CDbl(Trim(txtOuterDist.Text))
+        Catch ex As System.Exception
+
+        End Try
+        Try
             dTmpInnerDist = CDbl(Trim(txtInnerDist.Text))
         Catch ex As System.Exception
 
@@ -902,6 +906,7 @@ line:
             If pForm.InitForm(pFeatureLayerCols, m_pMap) Then
                 pForm.ShowDialog()
             End If
+            pForm.Dispose()
             pForm = Nothing
         End If
         btnClearBuffer.Enabled = True

@@ -85,6 +85,8 @@ Module mdlComm
                 Dim pElement2 As IElement
                 pElement1 = AddCreateElement(pPolyline1, pAV, pSymbol)
                 pElement2 = AddCreateElement(pPolyline2, pAV, pSymbol)
+                ' The second call cleared the view, so the first arm is added back before grouping.
+                pGraphicsContainer.AddElement(pElement1, 0)
                 GroupElements(pAV, pElement1, pElement2)
             End If
             ' For a point, pElement is never assigned, so Nothing is returned.

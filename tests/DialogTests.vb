@@ -89,6 +89,7 @@ Public Class DialogTests
             AddressOf CloseMessageBox,
             Sub(dialog)
                 Click(dialog, "向内缓冲")
+                SetText(dialog, "txtOuterDist", "abc")
                 SetText(dialog, "txtInnerDist", "0")
                 Click(dialog, "生成缓冲")
             End Sub,

@@ -245,10 +245,17 @@ Namespace DevExpress.XtraEditors
             m_rebuilding = False
         End Sub
 
+        ''' <summary>A picked button sets EditValue; as in DevExpress, the item that then shows as
+        ''' picked is the first whose Value equals it.</summary>
         Private Sub ButtonCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
             If Not CType(sender, RadioButton).Checked Then Return
-            m_index = Controls.IndexOf(CType(sender, Control))
-            EditValue = Properties.Items(m_index).Value
+            EditValue = Properties.Items(Controls.IndexOf(CType(sender, Control))).Value
+            Dim picked As Integer = Properties.Items.ToList().FindIndex(Function(radioItem) Equals(radioItem.Value, EditValue))
+            If picked <> Controls.IndexOf(CType(sender, Control)) Then
+                SelectedIndex = picked
+                Return
+            End If
+            m_index = picked
             If Not m_rebuilding Then RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
         End Sub
 
