@@ -230,6 +230,11 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
+        ''' <summary>The first item whose Value equals EditValue, or -1.</summary>
+        Private Function EditValueIndex() As Integer
+            Return Properties.Items.ToList().FindIndex(Function(radioItem) Equals(radioItem.Value, EditValue))
+        End Function
+
         ''' <summary>Picks the first item whose Value equals EditValue, and raises nothing.</summary>
         Private Sub RebuildButtons(ByVal sender As Object, ByVal e As EventArgs)
             m_rebuilding = True
@@ -240,7 +245,7 @@ Namespace DevExpress.XtraEditors
                 AddHandler button.CheckedChanged, AddressOf ButtonCheckedChanged
                 Controls.Add(button)
             Next
-            Dim picked As Integer = Properties.Items.ToList().FindIndex(Function(radioItem) Equals(radioItem.Value, EditValue))
+            Dim picked As Integer = EditValueIndex()
             If picked >= 0 Then SelectedIndex = picked
             m_rebuilding = False
         End Sub
@@ -249,9 +254,10 @@ Namespace DevExpress.XtraEditors
         ''' picked is the first whose Value equals it.</summary>
         Private Sub ButtonCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
             If Not CType(sender, RadioButton).Checked Then Return
-            EditValue = Properties.Items(Controls.IndexOf(CType(sender, Control))).Value
-            Dim picked As Integer = Properties.Items.ToList().FindIndex(Function(radioItem) Equals(radioItem.Value, EditValue))
-            If picked <> Controls.IndexOf(CType(sender, Control)) Then
+            Dim clicked As Integer = Controls.IndexOf(CType(sender, Control))
+            EditValue = Properties.Items(clicked).Value
+            Dim picked As Integer = EditValueIndex()
+            If picked <> clicked Then
                 SelectedIndex = picked
                 Return
             End If
