@@ -72,7 +72,6 @@ Public Class UCStatistic
         Dim pPolyline As IPolyline
         Dim pPolygon As IPolygon
         Dim pArea As IArea
-        Dim pFeat2 As IFeature
 
         I = 0
         L = 0
@@ -80,18 +79,17 @@ Public Class UCStatistic
         pFeature = pFCursor.NextFeature
         Do While Not pFeature Is Nothing
             I = I + 1
-            pFeat2 = pFeature
             Select Case stype
                 Case esriGeometryType.esriGeometryPoint
                 ' Points are only counted; they add no length or area.
                 Case esriGeometryType.esriGeometryPolyline
-                    pPolyline = pFeat2.Shape
+                    pPolyline = pFeature.Shape
                     ' Projecting into the map's spatial reference gives every layer's totals in
                     ' the same map units.
                     pPolyline.Project(mpMap.SpatialReference)
                     L = L + pPolyline.Length
                 Case esriGeometryType.esriGeometryPolygon
-                    pPolygon = pFeat2.Shape
+                    pPolygon = pFeature.Shape
                     pPolygon.Project(mpMap.SpatialReference)
                     pArea = pPolygon
                     A = A + pArea.Area
@@ -119,16 +117,12 @@ Public Class UCStatistic
         Dim A As Double
         Dim L As Double
         Dim C As Long           '计数
-        Dim pGridView As DevExpress.XtraGrid.Views.Grid.GridView
         Dim pDataView As DataView
-        Dim pItemValue As String
         Dim gType As String
-        Dim errors As String
         Try
             InitForm = True
             mpMap = pMap
             'a.统计表格
-            pDataTable = Nothing
             pDataTable = New DataTable()
             Me.GridView1.OptionsCustomization.AllowColumnMoving = False
             'b.建立列
