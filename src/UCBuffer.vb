@@ -205,7 +205,6 @@ line:
     End Function
 
     Private Sub SetBufferMode(ByVal sBufferMode As String)
-        Dim rdThold As DevExpress.XtraEditors.Controls.RadioGroupItem = New DevExpress.XtraEditors.Controls.RadioGroupItem
         ' The items are rebuilt for each shape kind. The selection handler matches on these
         ' captions, so its strings must stay identical.
         rdGrpBufferDirect.Properties.Items.Clear()
@@ -817,9 +816,8 @@ line:
             ' 发布选择图层改变了的事件
             If bSelected Then
                 ' 激发发生选择图层变化时候的事件
-                Dim e2 As System.EventArgs = New System.EventArgs
                 ' The event is raised once, after all layers have been processed.
-                RaiseEvent OnSelFeatureColChange(Me, e2)
+                RaiseEvent OnSelFeatureColChange(Me, New System.EventArgs)
             End If
 
             ' 刷新窗口
@@ -891,8 +889,7 @@ line:
             ' 发布选择图层改变了的事件
             If bSelected Then
                 ' 激发发生选择图层变化时候的事件
-                Dim e2 As System.EventArgs = New System.EventArgs
-                RaiseEvent OnSelFeatureColChange(Me, e2)
+                RaiseEvent OnSelFeatureColChange(Me, New System.EventArgs)
             End If
 
             ' 刷新窗口
