@@ -71,8 +71,8 @@ Public Class UCBuffer
                 ' the feature's stored shape as it is.
                 pGeometry = pFeature.ShapeCopy
                 ' Null and empty shapes are skipped so that Project and Buffer never receive them.
-                If pGeometry Is Nothing Then GoTo line
-                If pGeometry.IsEmpty Then GoTo line
+                If pGeometry Is Nothing Then GoTo NextFeature
+                If pGeometry.IsEmpty Then GoTo NextFeature
 
                 '将几何强制转换为地图单位
                 pGeometry.Project(pMap.SpatialReference)
@@ -97,7 +97,7 @@ Public Class UCBuffer
                         pTopoOper.Simplify()
                         m_pPolygons.Add(ConvertEnvelope2Polygon(pGeometry))
                 End Select
-line:
+NextFeature:
                 pFeature = pEnumFeature.Next
             Loop
             ' 初始化缓冲的距离
